@@ -104,24 +104,28 @@ Public Class ctrlImpostaScansione
         ' checked button writes the field.
         If RadioButtonMouse.Checked Then
             m_TipoInput = EnumTipoInput.Mouse
+            ImpostaVisibilitaOggettiScansioni()
         End If
     End Sub
 
     Private Sub RadioButtonTastiera_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonTastiera.CheckedChanged
         If RadioButtonTastiera.Checked Then
             m_TipoInput = EnumTipoInput.Tastiera
+            ImpostaVisibilitaOggettiScansioni()
         End If
     End Sub
 
     Private Sub RadioButtonScansioneManuale_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonScansioneManuale.CheckedChanged
         If RadioButtonScansioneManuale.Checked Then
             m_TipoInput = EnumTipoInput.ScansioneManuale
+            ImpostaVisibilitaOggettiScansioni()
         End If
     End Sub
 
     Private Sub RadioButtonScansioneAutomatica_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonScansioneAutomatica.CheckedChanged
         If RadioButtonScansioneAutomatica.Checked Then
             m_TipoInput = EnumTipoInput.ScansioneAutomatica
+            ImpostaVisibilitaOggettiScansioni()
         End If
     End Sub
 

@@ -5,7 +5,7 @@ Imports System.IO
 Public Class FormFlipBook
     Dim QuanteImmagini As Integer = 0
     Dim NomeFileSorgente As String = ""
-    Dim NomeCartellaImmaginiSorgente As String = My.Application.Info.DirectoryPath & "\pag\"
+    Dim NomeCartellaImmaginiSorgente As String = My.Application.Info.DirectoryPath & "/pag/"
     Dim NomeCartellaDestinazione As String = ""
     Dim NomeCartellaImmaginiDestinazione As String = ""
     Dim SorgenteOk As Boolean = False
@@ -25,16 +25,16 @@ Public Class FormFlipBook
         ' This is the same colour as the marker line in the CSS template. A book built without
         ' choosing a colour therefore keeps the template's background.
         LabelColore.BackColor = ColorTranslator.FromHtml("#C2CC79")
-        If Not Directory.Exists(My.Application.Info.DirectoryPath & "\temp\") Then
-            Directory.CreateDirectory(My.Application.Info.DirectoryPath & "\temp\")
+        If Not Directory.Exists(My.Application.Info.DirectoryPath & "/temp/") Then
+            Directory.CreateDirectory(My.Application.Info.DirectoryPath & "/temp/")
         End If
 
 
-        If Not Directory.Exists(My.Application.Info.DirectoryPath & "\pag\") Then
-            Directory.CreateDirectory(My.Application.Info.DirectoryPath & "\pag\")
+        If Not Directory.Exists(My.Application.Info.DirectoryPath & "/pag/") Then
+            Directory.CreateDirectory(My.Application.Info.DirectoryPath & "/pag/")
         End If
 
-        Dim di As New DirectoryInfo(My.Application.Info.DirectoryPath & "\temp\")
+        Dim di As New DirectoryInfo(My.Application.Info.DirectoryPath & "/temp/")
         For Each file As FileInfo In di.GetFiles("*.*", SearchOption.TopDirectoryOnly)
             Try
                 System.IO.File.Delete(file.FullName)
@@ -44,7 +44,7 @@ Public Class FormFlipBook
         ' Magick.NET, and Ghostscript through it, write intermediate files here. That is why the
         ' folder is created and emptied at startup. Files that cannot be deleted are skipped
         ' silently.
-        MagickNET.SetTempDirectory(My.Application.Info.DirectoryPath & "\temp\")
+        MagickNET.SetTempDirectory(My.Application.Info.DirectoryPath & "/temp/")
 
     End Sub
 
@@ -63,7 +63,7 @@ Public Class FormFlipBook
             ' The page folder is emptied before every read. Without this, pag files from a longer
             ' earlier PDF would remain and could be picked up by the File.Exists check in
             ' CreaPreview.
-            Dim di As New DirectoryInfo(My.Application.Info.DirectoryPath & "\pag\")
+            Dim di As New DirectoryInfo(My.Application.Info.DirectoryPath & "/pag/")
             For Each file As FileInfo In di.GetFiles("*.*", SearchOption.TopDirectoryOnly)
                 Try
                     System.IO.File.Delete(file.FullName)
@@ -89,7 +89,7 @@ Public Class FormFlipBook
                     QuanteImmagini += 1
                     ' Pages are numbered from 1 as pag1.jpg, pag2.jpg and so on. CreaPagine and
                     ' CreaPreview rebuild these exact names from the same counter.
-                    image.Write(My.Application.Info.DirectoryPath & "\pag\pag" & QuanteImmagini.ToString.Trim & ".jpg")
+                    image.Write(My.Application.Info.DirectoryPath & "/pag/pag" & QuanteImmagini.ToString.Trim & ".jpg")
                     LabelInformazioni.Text = "Sto processando la pagina n. " & QuanteImmagini.ToString.Trim & ". Attendi per favore."
                     My.Application.DoEvents()
                 Next
@@ -148,14 +148,14 @@ Public Class FormFlipBook
             ' folder is always new, the File.Copy calls below, which do not overwrite, cannot hit
             ' an existing file.
             Dim NomeLibro As Integer = 1
-            NomeCartellaLibro = NomeCartellaDestinazione & "\libro" & NomeLibro.ToString.Trim & "\"
+            NomeCartellaLibro = NomeCartellaDestinazione & "/libro" & NomeLibro.ToString.Trim & "/"
             While Directory.Exists(NomeCartellaLibro)
                 NomeLibro += 1
-                NomeCartellaLibro = NomeCartellaDestinazione & "\libro" & NomeLibro.ToString.Trim & "\"
+                NomeCartellaLibro = NomeCartellaDestinazione & "/libro" & NomeLibro.ToString.Trim & "/"
             End While
             System.IO.Directory.CreateDirectory(NomeCartellaLibro)
 
-            NomeCartellaImmaginiDestinazione = NomeCartellaLibro & "pagine\"
+            NomeCartellaImmaginiDestinazione = NomeCartellaLibro & "pagine/"
             System.IO.Directory.CreateDirectory(NomeCartellaImmaginiDestinazione)
             ' Order matters. CreaPagine needs the pagine folder created just above. CreaCSS writes
             ' into the css folder that CopiaCSS creates. CreaPreview saves into pagine as well.
@@ -199,7 +199,7 @@ Public Class FormFlipBook
 
         Dim bitmap As New Bitmap(larghezzaTOtale, altezzaTotale)
         Dim grafico As Graphics = Graphics.FromImage(bitmap)
-        Dim mioImage As Image = Image.FromFile(NomeCartellaImmaginiSorgente & "\pag1.jpg")
+        Dim mioImage As Image = Image.FromFile(NomeCartellaImmaginiSorgente & "/pag1.jpg")
         grafico.DrawImage(RidimensionaImmagine(mioImage, 61, 45), New Point(0, 0))
 
         Contatore = 0
@@ -207,13 +207,13 @@ Public Class FormFlipBook
         ' (x = 45), so the preview pairs pages like open spreads after a single first page.
         For x As Integer = 2 To QuanteImmagini Step 2
             Contatore += 1
-            mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "\pag" & x.ToString.Trim & ".jpg")
+            mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "/pag" & x.ToString.Trim & ".jpg")
             altezza = Contatore * 61
             grafico.DrawImage(RidimensionaImmagine(mioImage, 61, 45), New Point(0, altezza))
             ' The last even page may have no odd page after it. The existence check leaves that
             ' right slot empty instead of throwing.
-            If System.IO.File.Exists(NomeCartellaImmaginiSorgente & "\pag" & (x + 1).ToString.Trim & ".jpg") Then
-                mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "\pag" & (x + 1).ToString.Trim & ".jpg")
+            If System.IO.File.Exists(NomeCartellaImmaginiSorgente & "/pag" & (x + 1).ToString.Trim & ".jpg") Then
+                mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "/pag" & (x + 1).ToString.Trim & ".jpg")
                 grafico.DrawImage(RidimensionaImmagine(mioImage, 61, 45), New Point(45, altezza))
             End If
         Next
@@ -222,7 +222,7 @@ Public Class FormFlipBook
 
     End Sub
     Private Sub CreaCSS()
-        Dim linee As String() = System.IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "\system\modificare\libro2.txt")
+        Dim linee As String() = System.IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "/system/modificare/libro2.txt")
         For riga As Integer = 0 To linee.Count - 1
             Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
             TestoDaScrivere &= "Libro.css" & Chr(13) & Chr(10)
@@ -237,10 +237,10 @@ Public Class FormFlipBook
             My.Application.DoEvents()
         Next
 
-        System.IO.File.WriteAllLines(NomeCartellaLibro & "css\libro.css", linee)
+        System.IO.File.WriteAllLines(NomeCartellaLibro & "css/libro.css", linee)
     End Sub
     Private Sub CreaIndice()
-        Dim linee As String() = System.IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "\system\modificare\libro1.txt")
+        Dim linee As String() = System.IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "/system/modificare/libro1.txt")
         For riga As Integer = 0 To linee.Count - 1
             Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
             TestoDaScrivere &= "Libro.html" & Chr(13) & Chr(10)
@@ -255,7 +255,7 @@ Public Class FormFlipBook
                 ' Comparing a string with "" using > is true for any non-empty string.
                 If NomeFileMusica.Trim > "" Then
                     System.IO.Directory.CreateDirectory(NomeCartellaLibro & "musica")
-                    System.IO.File.Copy(NomeFileMusica, NomeCartellaLibro & "musica\" & NomeFileMusicaSenzaPercorso)
+                    System.IO.File.Copy(NomeFileMusica, NomeCartellaLibro & "musica/" & NomeFileMusicaSenzaPercorso)
                     ' The src is a relative URL with a forward slash, pointing at the musica
                     ' folder created just above inside the book folder.
                     linee(riga) = "<div class=" & Virgolette & "musica" & Virgolette & "><audio autoplay controls src=" & Virgolette & "musica/" & NomeFileMusicaSenzaPercorso & Virgolette & " ></audio></div>"
@@ -272,8 +272,8 @@ Public Class FormFlipBook
         System.IO.File.WriteAllLines(NomeCartellaLibro & "libro.html", linee)
     End Sub
     Private Sub CopiaJs()
-        Dim cartellaorigineJS As String = My.Application.Info.DirectoryPath & "\system\js\"
-        Dim cartelladestinazioneJs As String = NomeCartellaLibro & "js\"
+        Dim cartellaorigineJS As String = My.Application.Info.DirectoryPath & "/system/js/"
+        Dim cartelladestinazioneJs As String = NomeCartellaLibro & "js/"
         System.IO.Directory.CreateDirectory(cartelladestinazioneJs)
         Dim nf As String = "compress.sh"
         Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
@@ -403,8 +403,8 @@ Public Class FormFlipBook
 
 
     Private Sub CopiaImg()
-        Dim cartellaorigineImg As String = My.Application.Info.DirectoryPath & "\system\img\"
-        Dim cartelladestinazioneImg As String = NomeCartellaLibro & "img\"
+        Dim cartellaorigineImg As String = My.Application.Info.DirectoryPath & "/system/img/"
+        Dim cartelladestinazioneImg As String = NomeCartellaLibro & "img/"
         System.IO.Directory.CreateDirectory(cartelladestinazioneImg)
         Dim nf As String = "favicon.png"
         Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
@@ -443,8 +443,8 @@ Public Class FormFlipBook
 
     End Sub
     Private Sub CopiaCSS()
-        Dim cartellaorigineCSS As String = My.Application.Info.DirectoryPath & "\system\css\"
-        Dim cartelladestinazioneCSS As String = NomeCartellaLibro & "css\"
+        Dim cartellaorigineCSS As String = My.Application.Info.DirectoryPath & "/system/css/"
+        Dim cartelladestinazioneCSS As String = NomeCartellaLibro & "css/"
         System.IO.Directory.CreateDirectory(cartelladestinazioneCSS)
         Dim nf As String = "jquery.ui.css"
         Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
@@ -473,7 +473,7 @@ Public Class FormFlipBook
         For x As Integer = 1 To QuanteImmagini
             LabelStoRealizzando.Text = "Sto realizzando la pagina" & x.ToString
             My.Application.DoEvents()
-            mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "\pag" & x.ToString.Trim & ".jpg")
+            mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "/pag" & x.ToString.Trim & ".jpg")
             mia = RidimensionaImmagine(mioImage, 650, 460)
             mia.Save(NomeCartellaImmaginiDestinazione & x.ToString.Trim & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
 
@@ -487,11 +487,11 @@ Public Class FormFlipBook
     ''' Height comes before width here, the reverse of the Bitmap constructor. The call (img, 650,
     ''' 460) gives a page 460 wide and 650 tall, and (img, 61, 45) a thumbnail 45 wide and 61 tall.
     ''' The page is stretched to fill the box, so its aspect ratio is not kept. The result is a new
-    ''' 16-bit RGB555 bitmap.
+    ''' 24-bit RGB bitmap (libgdiplus, under Mono, cannot draw on a 16-bit RGB555 one).
     ''' </summary>
     Private Function RidimensionaImmagine(ByVal image As Image, ByVal Altezza As Integer, ByVal Larghezza As Integer) As Image
 
-        Dim result As Image = New Bitmap(Larghezza, Altezza, System.Drawing.Imaging.PixelFormat.Format16bppRgb555)
+        Dim result As Image = New Bitmap(Larghezza, Altezza, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         Using grafico As Graphics = Graphics.FromImage(result)
             grafico.InterpolationMode = InterpolationMode.HighQualityBicubic
             grafico.DrawImage(image, 0, 0, Larghezza, Altezza)
@@ -543,7 +543,7 @@ Public Class FormFlipBook
         End Try
 
         MioProcesso.StartInfo.Arguments = ParametriAvvio
-        MioProcesso.StartInfo.FileName = NomeFile
+        MioProcesso.StartInfo.FileName = Path.Combine(NomeCartella, NomeFile)
         MioProcesso.StartInfo.WorkingDirectory = NomeCartella
         Try
             MioProcesso.Start()
@@ -564,57 +564,57 @@ Public Class FormFlipBook
 
     Private Sub RealizzareIlFlipbookToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareIlFlipbookToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\01.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/01.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\01.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/01.mp4")
         End Try
     End Sub
 
     Private Sub CaratteristicheDelPDFToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CaratteristicheDelPDFToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\02.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/02.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\02.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/02.mp4")
         End Try
     End Sub
 
     Private Sub RealizzareLoSchemaUtilizzandoGoogleDriveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareLoSchemaUtilizzandoGoogleDriveToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\03.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/03.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\03.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/03.mp4")
         End Try
     End Sub
 
     Private Sub CondividereLoSchemaUtilizzandoGoogleDriveConAccountPerGliStudentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CondividereLoSchemaUtilizzandoGoogleDriveConAccountPerGliStudentiToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\04.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/04.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\04.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/04.mp4")
         End Try
     End Sub
 
     Private Sub CondividereLoSchemaUtilizzandoGoogleDriveSenzaAccountPerGliStudentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CondividereLoSchemaUtilizzandoGoogleDriveSenzaAccountPerGliStudentiToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\05.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/05.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\05.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/05.mp4")
         End Try
     End Sub
 
     Private Sub RealizzareIlGiornalinoOfflineUtilizzandoUnElaboratoreDiTestiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareIlGiornalinoOfflineUtilizzandoUnElaboratoreDiTestiToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\06.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/06.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\06.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/06.mp4")
         End Try
     End Sub
 
     Private Sub RealizzareIlGiornalinoOfflineUtilizzandoUnoStrumentoDiPresentazioneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareIlGiornalinoOfflineUtilizzandoUnoStrumentoDiPresentazioneToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "\indicazioni\", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "\indicazioni\07.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/07.mp4" & Chr(34))
         Catch ex As Exception
-            Process.Start(My.Application.Info.DirectoryPath & "\indicazioni\07.mp4")
+            Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/07.mp4")
         End Try
     End Sub
 End Class

@@ -1,0 +1,1 @@
+# Blank placeholder: nothing in the book runs this file (see README).

@@ -1,0 +1,1 @@
+// Blank placeholder: libro.html does not load this file (see README).
