@@ -10,6 +10,8 @@ Public Class clsSuoni
 
 #Region "Dichiarazioni API"
 
+    ' A Declare passes its Strings by reference: no answer is wanted, so an empty one is passed
+    ' rather than Nothing, which Mono's marshalling does not take.
     Declare Function mciSendString Lib "winmm.dll" Alias "mciSendString" (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, ByVal uReturnLength As Integer, ByVal hwndCallback As Integer) As Integer
 
     Declare Function GetShortPathName Lib "kernel32.dll" Alias "GetShortPathName" (ByVal lpszLongPath As String, _
@@ -73,7 +75,7 @@ Public Class clsSuoni
             mciString &= " wait"
         End If
         Try
-            mciSendString(mciString, Nothing, 0, 0)
+            mciSendString(mciString, "", 0, 0)
         Catch ex As Exception
             ' anche silenziosamente...
         End Try
@@ -81,7 +83,7 @@ Public Class clsSuoni
 
     Public Sub Stoppa()
         Dim mciString As String = "close " & Me.m_ShortFileName
-        mciSendString(mciString, Nothing, 0, 0)
+        mciSendString(mciString, "", 0, 0)
     End Sub
 
     Private Function GetShortFileName(ByVal fileName As String) As String
