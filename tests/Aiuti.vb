@@ -56,6 +56,12 @@ Public Module Aiuti
         Return Function() Mostrato
     End Function
 
+    Public Sub Cancella(ByVal Cartella As String, ByVal Modello As String)
+        For Each Vecchio As String In IO.Directory.GetFiles(Cartella, Modello)
+            IO.File.Delete(Vecchio)
+        Next
+    End Sub
+
     Public Function TestiDi(ByVal Controllo As Control) As String
         Dim Testo As String = Controllo.Text
         For Each Figlio As Control In Controllo.Controls

@@ -133,9 +133,7 @@ Public Class LibBririvexTest
     <Test>
     Public Sub CatturaNumeraLeImmagini()
         Dim Cartella As String = clsGestioneCartelle.NomeCartellaFileTemporanei
-        For Each Vecchia As String In Directory.GetFiles(Cartella, "Rad*.png")
-            File.Delete(Vecchia)
-        Next
+        Cancella(Cartella, "Rad*.png")
         Dim c = Ospita(Of ctrlCatturaSchermo)()
         Application.DoEvents()
         c.CatturaImmagine("Rad", 205)
