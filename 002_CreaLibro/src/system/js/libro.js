@@ -1,6 +1,6 @@
 // The book of libro.html: page 1 alone, then the pages two by two from pagine/N.jpg. A click on
-// the right half of the book or the right arrow turns forwards, on the left half or the left
-// arrow turns back. opzioni.pages is the number of pages.
+// the left page of two or the left arrow turns back, a click elsewhere on the book or the right
+// arrow turns forwards. opzioni.pages is the number of pages.
 function Libro(opzioni) {
   var libro = document.getElementById('libro');
   var ultima = Math.floor(opzioni.pages / 2);
@@ -26,8 +26,7 @@ function Libro(opzioni) {
   }
 
   libro.addEventListener('click', function (e) {
-    var riquadro = libro.getBoundingClientRect();
-    gira(e.clientX < riquadro.left + riquadro.width / 2 ? -1 : 1);
+    gira(libro.children.length > 1 && e.target === libro.firstChild ? -1 : 1);
   });
   document.addEventListener('keydown', function (e) {
     if (e.key === 'ArrowRight') gira(1);
