@@ -187,7 +187,6 @@ Namespace com.sun.star
         Inherits OggettoUno
 
         Public ReadOnly Pagina As New OggettoUno()
-        Public Chiuso As Boolean
 
         ''' <summary>
         ''' A4 upright, until the page style is set.
@@ -213,8 +212,10 @@ Namespace com.sun.star
             File.WriteAllLines(PercorsoDaUrl(Url), Righe)
         End Sub
 
+        ''' <summary>
+        ''' No window or file stays open in the stand-in: there is nothing to release.
+        ''' </summary>
         Public Sub close(ByVal Delega As Boolean)
-            Chiuso = True
         End Sub
 
         Protected MustOverride ReadOnly Property Tipo As String
