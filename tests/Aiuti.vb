@@ -6,16 +6,15 @@ Imports System.Reflection
 ''' </summary>
 Public Module Aiuti
 
-    Private Const Tutti As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Const Tutti As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
 
     Public Function Membro(ByVal Oggetto As Object, ByVal Nome As String) As Object
-        Dim Tipo As Type = If(TypeOf Oggetto Is Type, DirectCast(Oggetto, Type), Oggetto.GetType())
-        Dim Istanza As Object = If(TypeOf Oggetto Is Type, Nothing, Oggetto)
+        Dim Tipo As Type = Oggetto.GetType()
         Do While Tipo IsNot Nothing
             Dim p As PropertyInfo = Tipo.GetProperty(Nome, Tutti)
-            If p IsNot Nothing Then Return p.GetValue(Istanza)
+            If p IsNot Nothing Then Return p.GetValue(Oggetto)
             Dim c As FieldInfo = Tipo.GetField(Nome, Tutti)
-            If c IsNot Nothing Then Return c.GetValue(Istanza)
+            If c IsNot Nothing Then Return c.GetValue(Oggetto)
             Tipo = Tipo.BaseType
         Loop
         Throw New MissingMemberException(Nome)
