@@ -104,9 +104,15 @@ Public Class CreaLibroTest
     End Sub
 
     <Test>
-    Public Sub PdfDiUnaPaginaNonAbilitaIlLibro()
+    Public Sub PdfCortoODannegiatoNonAbilitaIlLibro()
         ScegliPdfECartella(1)
         Assert.That(Testo("LabelInformazioni"), [Is].EqualTo("Il giornalino avrà 1 pagine."))
+        Assert.That(DirectCast(Membro(Finestra, "ButtonAvvia"), Button).Enabled, [Is].False)
+
+        Dim Rotto As String = Path.Combine(Destinazione, "rotto.pdf")
+        File.WriteAllText(Rotto, "non sono un PDF")
+        Clic("ButtonIndirizzoSorgente", Sub(d) d.FileName = Rotto)
+        Assert.That(Testo("LabelInformazioni"), [Is].EqualTo("Non riesco a leggere il PDF - operazione interrotta"))
         Assert.That(DirectCast(Membro(Finestra, "ButtonAvvia"), Button).Enabled, [Is].False)
     End Sub
 

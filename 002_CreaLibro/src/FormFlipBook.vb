@@ -79,29 +79,34 @@ Public Class FormFlipBook
             ' Pages are rendered at 96 DPI, so an A4 page comes out at about 794 x 1123 pixels
             ' before resizing.
             settings.Density = New Density(96, 96)
-            Using images As MagickImageCollection = New MagickImageCollection()
-                ' The count restarts for each PDF so numbering and the page total match the file
-                ' just read.
+            Try
+                Using images As MagickImageCollection = New MagickImageCollection()
+                    ' The count restarts for each PDF so numbering and the page total match the file
+                    ' just read.
+                    QuanteImmagini = 0
+                    images.Read(NomeFileSorgente, settings)
+                    For Each image In images
+                        image.Format = MagickFormat.Jpeg
+                        QuanteImmagini += 1
+                        ' Pages are numbered from 1 as pag1.jpg, pag2.jpg and so on. CreaPagine and
+                        ' CreaPreview rebuild these exact names from the same counter.
+                        image.Write(My.Application.Info.DirectoryPath & "/pag/pag" & QuanteImmagini.ToString.Trim & ".jpg")
+                        LabelInformazioni.Text = "Sto processando la pagina n. " & QuanteImmagini.ToString.Trim & ". Attendi per favore."
+                        My.Application.DoEvents()
+                    Next
+                End Using
+                LabelInformazioni.Text = "Il giornalino avrà " & QuanteImmagini.ToString.Trim & " pagine."
+                LabelInformazioni.BackColor = Color.LightSeaGreen
+            Catch ex As Exception
+                ' A damaged PDF, or no Ghostscript, leaves no usable pages.
                 QuanteImmagini = 0
-                images.Read(NomeFileSorgente, settings)
-                For Each image In images
-                    image.Format = MagickFormat.Jpeg
-                    QuanteImmagini += 1
-                    ' Pages are numbered from 1 as pag1.jpg, pag2.jpg and so on. CreaPagine and
-                    ' CreaPreview rebuild these exact names from the same counter.
-                    image.Write(My.Application.Info.DirectoryPath & "/pag/pag" & QuanteImmagini.ToString.Trim & ".jpg")
-                    LabelInformazioni.Text = "Sto processando la pagina n. " & QuanteImmagini.ToString.Trim & ". Attendi per favore."
-                    My.Application.DoEvents()
-                Next
-            End Using
-            LabelInformazioni.Text = "Il giornalino avrà " & QuanteImmagini.ToString.Trim & " pagine."
-            LabelInformazioni.BackColor = Color.LightSeaGreen
+                LabelInformazioni.Text = "Non riesco a leggere il PDF - operazione interrotta"
+            End Try
         End If
-        ' Only a PDF with at least two pages marks the source as ready.
-        If QuanteImmagini > 1 Then
-            SorgenteOk = True
-            ControllaColoreLabelInformazioni()
-        End If
+        ' Only a PDF with at least two pages marks the source as ready; the flag is recomputed
+        ' after every read, so a shorter or unreadable PDF disables the build again.
+        SorgenteOk = QuanteImmagini > 1
+        ControllaColoreLabelInformazioni()
     End Sub
 
 
@@ -200,7 +205,11 @@ Public Class FormFlipBook
         Dim bitmap As New Bitmap(larghezzaTOtale, altezzaTotale)
         Dim grafico As Graphics = Graphics.FromImage(bitmap)
         Dim mioImage As Image = Image.FromFile(NomeCartellaImmaginiSorgente & "/pag1.jpg")
-        grafico.DrawImage(RidimensionaImmagine(mioImage, 61, 45), New Point(0, 0))
+        ' Each page and its thumbnail are released once drawn, and the preview once saved.
+        Using Miniatura As Image = RidimensionaImmagine(mioImage, 61, 45)
+            grafico.DrawImage(Miniatura, New Point(0, 0))
+        End Using
+        mioImage.Dispose()
 
         Contatore = 0
         ' Even pages go in the left column (x = 0) and the following odd page in the right column
@@ -209,15 +218,23 @@ Public Class FormFlipBook
             Contatore += 1
             mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "/pag" & x.ToString.Trim & ".jpg")
             altezza = Contatore * 61
-            grafico.DrawImage(RidimensionaImmagine(mioImage, 61, 45), New Point(0, altezza))
+            Using Miniatura As Image = RidimensionaImmagine(mioImage, 61, 45)
+                grafico.DrawImage(Miniatura, New Point(0, altezza))
+            End Using
+            mioImage.Dispose()
             ' The last even page may have no odd page after it. The existence check leaves that
             ' right slot empty instead of throwing.
             If System.IO.File.Exists(NomeCartellaImmaginiSorgente & "/pag" & (x + 1).ToString.Trim & ".jpg") Then
                 mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "/pag" & (x + 1).ToString.Trim & ".jpg")
-                grafico.DrawImage(RidimensionaImmagine(mioImage, 61, 45), New Point(45, altezza))
+                Using Miniatura As Image = RidimensionaImmagine(mioImage, 61, 45)
+                    grafico.DrawImage(Miniatura, New Point(45, altezza))
+                End Using
+                mioImage.Dispose()
             End If
         Next
         bitmap.Save(NomeCartellaImmaginiDestinazione & "preview.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        grafico.Dispose()
+        bitmap.Dispose()
 
 
     End Sub
@@ -479,6 +496,10 @@ Public Class FormFlipBook
 
             mib = RidimensionaImmagine(mioImage, 1450, 1025)
             mib.Save(NomeCartellaImmaginiDestinazione & x.ToString.Trim & "-large.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            ' Released at once, so memory does not pile up over many pages and pagN.jpg is unlocked.
+            mioImage.Dispose()
+            mia.Dispose()
+            mib.Dispose()
 
         Next
     End Sub
