@@ -92,13 +92,16 @@ Public Class OfficeTest
     Public Sub CifreColorateDelNumeroInLettere()
         Dim Rapporto As New clsOO_Testo()
         NuovoDocumento()
-        clsOO_Testo.InserisciTabella(3, 1)
+        clsOO_Testo.InserisciTabella(3, 2)
         Rapporto.ScriviNumeroQuattroCifreInTabella(1, 1, "DUEMILA TRECENTO", "DUEMILA", "TRECENTO", "", "")
         Rapporto.ScriviNumeroQuattroCifreInTabella(2, 1, "DICIASSETTE", "", "", "DICIA", "SSETTE")
         Rapporto.ScriviNumeroQuattroCifreInTabella(3, 1, "TREDICI", "", "", "DICI", "TRE")
         Rapporto.ScriviNumeroDuePeriodiInTabella(1, 1, "ABCDEF", "AB", "EF")
-        Assert.That(Contenuto().Last(), [Is].EqualTo(
-            "T: [#FFA500]AB[/]CD[#0000FF]EF[/] | [#FF0000]DICIA[/][#0303CC]SSETTE[/] | [#0303CC]TRE[/][#FF0000]DICI[/]"))
+        ' The colour is given as an OLE colour number, red being 255.
+        Rapporto.InserisciTestoColoratoNellaCella(1, 2, "rosso", CStr(ColorTranslator.ToOle(Color.Red)))
+        Assert.That(Contenuto().Skip(3), [Is].EqualTo({
+            "T: [#FFA500]AB[/]CD[#FF0000]EF[/] | [#FF0000]DICIA[/][#0303CC]SSETTE[/] | [#0303CC]TRE[/][#FF0000]DICI[/]",
+            "T: [#FF0000]rosso[/] |  | "}))
     End Sub
 
     <Test>
@@ -187,18 +190,26 @@ Public Class OfficeTest
         Griglia.Rows.Add("Anna", "x1", 8)
         Griglia.Rows.Add("Luca", "x2", Nothing)
         Ospite.Show()
+        NuovoDocumento()
+        ClsOO_Calcolo.CreaDocumentoNascosto()
+        Assert.That(Contenuto()(0), [Is].EqualTo("OFFICE-STANDIN calc"), "il foglio nascosto prende il posto del documento di testo")
 
         ClsOO_Calcolo.StampaGriglia(Griglia, "Classe 3A")
         Dim Foglio As String() = Contenuto()
+        Griglia.Rows.Clear()
+        ClsOO_Calcolo.StampaGriglia(Griglia, "Vuota")
+        Dim FoglioVuoto As String() = Contenuto()
         Ospite.Close()
 
         Assert.That(Foglio(0), [Is].EqualTo("OFFICE-STANDIN calc"))
         Assert.That(Foglio(1), Does.StartWith("pagina: orizzontale").And.Contain("Height=14800").And.Contain("Width=21000").And.Contain("TopMargin=700"))
-        Assert.That(Foglio, Has.Member("colonna A: Width=6666").And.Member("colonna B: IsVisible=False").And.Member("colonna C: Width=20000"))
-        Assert.That(Foglio.Single(Function(r) r.StartsWith("intervallo A1:C1: unito")), Does.Contain("LeftBorder={Color=0 InnerLineWidth=10}"))
+        ' The hidden column's width is left out of the page's share.
+        Assert.That(Foglio, Has.Member("colonna A: Width=6666").And.Member("colonna B: IsVisible=False").And.Member("colonna C: Width=13333"))
+        Assert.That(Foglio.Single(Function(r) r.StartsWith("intervallo A1:C1: unito")), Does.Contain("LeftBorder={Color=0 OuterLineWidth=10}"))
         Assert.That(Foglio.Single(Function(r) r.StartsWith("A1 = ")), Does.StartWith("A1 = ""Classe 3A""").And.Contain("CharWeight=150"))
         Assert.That(Foglio.Where(Function(r) r Like "[A-C][3-5] = *").Select(Function(r) r.Substring(0, r.IndexOf("""", 6) + 1)),
                     [Is].EqualTo({"A3 = ""Nome""", "C3 = ""Voto""", "A4 = ""Anna""", "C4 = ""8""", "A5 = ""Luca""", "C5 = """""}))
+        Assert.That(FoglioVuoto.Where(Function(r) r Like "[A-C]# = *").Select(Function(r) r.Substring(0, 2)), [Is].EqualTo({"A1", "A3", "C3"}), "a grid with no rows prints its title and headers")
     End Sub
 
 End Class

@@ -48,7 +48,8 @@ Public Class ClsOO_Calcolo
     End Function
 
     ''' <summary>
-    ''' Errors are swallowed, so on failure m_OggDocumento keeps whatever it held before.
+    ''' Errors are swallowed; on failure m_OggDocumento is cleared, so no earlier document is
+    ''' written into by mistake.
     ''' </summary>
     Public Shared Sub ApriDocumento(ByVal NomeDocumento As String)
         Try
@@ -60,13 +61,13 @@ Public Class ClsOO_Calcolo
             m_OggDocumento = m_OggDesktop.loadComponentFromURL(NomeDocumento, "_blank", 0, m_NessunParametro())
 
         Catch ex As Exception
-
+            m_OggDocumento = Nothing
         End Try
 
     End Sub
     Public Shared Sub CreaDocumentoNascosto()
         Try
-            Dim args(1) As Object
+            Dim args(0) As Object
             ' Hidden loads the document without showing a window.
             args(0) = MakePropertyValue("Hidden", True)
 
@@ -76,7 +77,8 @@ Public Class ClsOO_Calcolo
             m_OggDocumento = m_OggDesktop.loadComponentFromURL("private:factory/scalc", "_blank", 0, args)
 
         Catch ex As Exception
-
+            ' As in ApriDocumento, no earlier document is left to write into.
+            m_OggDocumento = Nothing
         End Try
 
     End Sub
@@ -257,22 +259,21 @@ Public Class ClsOO_Calcolo
         TotaleLarghezza = 0
         NumColonneVisibili = 0
 
-        ' Every column is counted, hidden or not. Hidden widths are included in TotaleLarghezza,
-        ' and NumColonneVisibili always equals ColumnCount.
+        ' Every column is counted, hidden or not, so NumColonneVisibili always equals ColumnCount.
+        ' Only visible widths go into TotaleLarghezza, the width that the page shares out.
         For iCol = 0 To DataGridViewDaStampare.ColumnCount - 1
             NumColonneVisibili = NumColonneVisibili + 1
             LarghezzaColonne(iCol) = DataGridViewDaStampare.Columns(iCol).Width
-            TotaleLarghezza = TotaleLarghezza + LarghezzaColonne(iCol)
+            If DataGridViewDaStampare.Columns(iCol).Visible Then TotaleLarghezza = TotaleLarghezza + LarghezzaColonne(iCol)
         Next
 
         'TOTAL MISURA IN PIXEL
         For iCol = 0 To NumColonneVisibili - 1
             If DataGridViewDaStampare.Columns(iCol).Visible = True Then
-                ' Each width becomes a share of 20000 (1/100 mm). For example, with a total of 700
-                ' px and a 200 px column, Int(700 / 200) = 3, then Int(20000 / 3) = 6666. Both Int
-                ' steps truncate, so the printed widths can add up to less than 20000.
-                LarghezzaOttimizzataColonne(iCol) = Int(TotaleLarghezza / LarghezzaColonne(iCol))
-                LarghezzaOttimizzataColonne(iCol) = Int(20000 / LarghezzaOttimizzataColonne(iCol))
+                ' Each width becomes its share of 20000 (1/100 mm). For example, with a total of 600
+                ' px, a 200 px column gets Int(20000 * 200 / 600) = 6666, so the printed widths add
+                ' up to 20000 at most.
+                LarghezzaOttimizzataColonne(iCol) = Int(20000 * LarghezzaColonne(iCol) / TotaleLarghezza)
             End If
         Next iCol
 
@@ -338,9 +339,8 @@ Public Class ClsOO_Calcolo
             End If
         Next
 
-        ' The grid must have at least one row and one column; reading cell (0, 0) raises
-        ' otherwise, and nothing here catches it.
-        ColonnaSelezionata = DataGridViewDaStampare(0, 0)
+        ' Cell (0, 0) exists only in a grid with rows; a grid with none prints its headers alone.
+        If DataGridViewDaStampare.RowCount > 0 Then ColonnaSelezionata = DataGridViewDaStampare(0, 0)
 
         For IndiceRiga = 0 To DataGridViewDaStampare.RowCount - 1
             For IndiceColonna = 0 To DataGridViewDaStampare.ColumnCount - 1
@@ -382,7 +382,7 @@ Public Class ClsOO_Calcolo
         ' must have set m_IntervalloDiCelleFoglioCalcolo first.
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.InnerLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = NumeroRighe
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("LeftBorder", oCellBorder)
@@ -393,7 +393,7 @@ Public Class ClsOO_Calcolo
         Dim oCellBorder As Object
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.InnerLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = NumeroRighe
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("RightBorder", oCellBorder)
@@ -405,7 +405,7 @@ Public Class ClsOO_Calcolo
         Dim oCellBorder As Object
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.InnerLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = NumeroRighe
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("TopBorder", oCellBorder)
@@ -417,7 +417,7 @@ Public Class ClsOO_Calcolo
         Dim oCellBorder As Object
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.InnerLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = NumeroRighe
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("BottomBorder", oCellBorder)

@@ -46,7 +46,7 @@ Public Class clsOO_Testo
     ''' window.
     ''' </summary>
     Public Shared Sub ApriDocumentoNascosto(ByVal NomeDocumento As String)
-        Dim args(1) As Object
+        Dim args(0) As Object
         args(0) = MakePropertyValue("Hidden", True)
         m_OggServiceManager = CreateObject("com.sun.star.ServiceManager")
         m_OggDesktop = m_OggServiceManager.createInstance("com.sun.star.frame.Desktop")
@@ -79,11 +79,13 @@ Public Class clsOO_Testo
             NomeDocumento, "_blank", 0, m_NessunParametro _
             )
         Catch ex As Exception
+            ' No earlier document is left for the next calls to write into by mistake.
+            m_OggDocumento = Nothing
         End Try
     End Sub
     Public Shared Sub CreaDocumentoNascosto()
         Try
-            Dim args(1) As Object
+            Dim args(0) As Object
             args(0) = MakePropertyValue("Hidden", True)
             m_OggServiceManager = CreateObject("com.sun.star.ServiceManager")
             m_OggDesktop = CreateUnoService("com.sun.star.frame.Desktop")
@@ -152,7 +154,7 @@ Public Class clsOO_Testo
             NumeroFile = NumeroFile + 1
             IndiceSerie = clsGestioneCartelle.NomeCartellaProgramma & NomeReport & "-" & TestoDataFile & "-" & NumeroFile.ToString.Trim & ".pdf"
         End While
-        Dim args(1) As Object
+        Dim args(0) As Object
         ' The export filter is what makes storeToURL write PDF instead of the native format. The
         ' document stays open.
         args(0) = MakePropertyValue("FilterName", "writer_pdf_Export")
@@ -201,9 +203,9 @@ Public Class clsOO_Testo
     End Function
     Private Function ColoreConvertito(ByVal ColoreDaConvertire As Double) As String
         Dim StringaColore As String
-        StringaColore = Hex(ColoreDaConvertire)
+        StringaColore = Right("00000" & Hex(ColoreDaConvertire), 6)
         ' Swaps the first and third byte pairs of the hex text, e.g. 1193046 (hex 123456) becomes
-        ' "563412". Hex output is not zero-padded, so 255 gives just "FF".
+        ' "563412". The text is padded to six digits first, so 255 (OLE red) gives "FF0000".
         ColoreConvertito = (Mid$(StringaColore, 5, 2) & Mid$(StringaColore, 3, 2) & Mid$(StringaColore, 1, 2))
     End Function
     Public Shared Function OggettoGraficoIncluso(ByVal IndirizzoImmagine As String) As Object
@@ -281,9 +283,9 @@ Public Class clsOO_Testo
         ' The array has N+1 slots. Slot 0 stays empty so the files are stored 1-based.
         ReDim MatriceImmagini(NumeroImmagini)
         Indice = 1
-        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, "*.png")
-            ' The count above matches names starting with NomeRadice. This loop matches any full
-            ' path containing it, and returns files in the order the file system gives.
+        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, NomeRadice & "*.png")
+            ' The loop lists the same files as the count above, names starting with NomeRadice,
+            ' so the array cannot overflow. Files come in the order the file system gives.
             If (InStr(NomeFileImmagine, NomeRadice) > 0) Then
                 MatriceImmagini(Indice) = NomeFileImmagine
                 Indice = Indice + 1
@@ -314,7 +316,7 @@ Public Class clsOO_Testo
         InserisciTabella(2, NumeroImmagini \ 2 + 1)
         ReDim MatriceImmagini(NumeroImmagini)
         Indice = 1
-        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, "*.png")
+        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, NomeRadice & "*.png")
             If (InStr(NomeFileImmagine, NomeRadice) > 0) Then
                 MatriceImmagini(Indice) = NomeFileImmagine
                 Indice = Indice + 1
@@ -352,7 +354,7 @@ Public Class clsOO_Testo
         InserisciTabella(3, NumeroImmagini \ 3 + 1)
         ReDim MatriceImmagini(NumeroImmagini)
         Indice = 1
-        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, "*.png")
+        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, NomeRadice & "*.png")
             If (InStr(NomeFileImmagine, NomeRadice) > 0) Then
                 MatriceImmagini(Indice) = NomeFileImmagine
                 Indice = Indice + 1
@@ -397,7 +399,7 @@ Public Class clsOO_Testo
         InserisciTabella(3, (NumeroImmagini \ 3 + 1) * 2)
         ReDim MatriceImmagini(NumeroImmagini)
         Indice = 1
-        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, "*.png")
+        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, NomeRadice & "*.png")
             If (InStr(NomeFileImmagine, NomeRadice) > 0) Then
                 MatriceImmagini(Indice) = NomeFileImmagine
                 Indice = Indice + 1
@@ -440,12 +442,16 @@ Public Class clsOO_Testo
         Dim m_OggGrafico As Object
         m_OggGrafico = OggettoGraficoIncluso(NomeImmagine)
         m_OggGrafico.Width = LarghezzaImmagine
-        ' The Bitmap is used only to read the pixel width and height.
-        BitmapImmagine = New Bitmap(System.Drawing.Image.FromFile(NomeImmagine))
+        ' The Bitmap is used only to read the pixel width and height; both images are released
+        ' after, so the file is not left locked.
+        Dim ImmagineLetta As Image = System.Drawing.Image.FromFile(NomeImmagine)
+        BitmapImmagine = New Bitmap(ImmagineLetta)
+        ImmagineLetta.Dispose()
         ' Height keeps the image's aspect ratio from its pixel size, e.g. width 5000 with an
         ' 800x600 image gives 5000*600/800 = 3750. The division is floating point and is rounded
         ' when stored in the Integer.
         ALtezzaImmagine = LarghezzaImmagine * BitmapImmagine.Height / BitmapImmagine.Width
+        BitmapImmagine.Dispose()
         m_OggGrafico.Height = ALtezzaImmagine
         ' 1 is TextContentAnchorType.AS_CHARACTER, so the image flows like a character in the
         ' cell's paragraph and follows its centring.
@@ -481,7 +487,7 @@ Public Class clsOO_Testo
         InserisciTabella(3, (NumeroImmagini \ 3 + 1) * 2)
         ReDim MatriceImmagini(NumeroImmagini)
         Indice = 1
-        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, "*.png")
+        For Each NomeFileImmagine In My.Computer.FileSystem.GetFiles(clsGestioneCartelle.NomeCartellaFileTemporanei, FileIO.SearchOption.SearchTopLevelOnly, NomeRadice & "*.png")
             If (InStr(NomeFileImmagine, NomeRadice) > 0) Then
                 MatriceImmagini(Indice) = NomeFileImmagine
                 Indice = Indice + 1
@@ -621,7 +627,8 @@ Public Class clsOO_Testo
         NomeCella = Chr(64 + QualeColonna) & QualeRiga
         m_OggCella = m_OggTabella.getCellByName(NomeCella)
         m_OggCursoreTesto = m_OggCella.createTextCursor()
-        m_OggCursoreTesto.setPropertyValue("CharColor", ColoreConvertito(CDbl(Colore)))
+        ' The suite takes the colour as a number, so the RGB hex text is converted back.
+        m_OggCursoreTesto.setPropertyValue("CharColor", ConvertiEsadecimale(ColoreConvertito(CDbl(Colore))))
         m_OggCursoreTesto.SetPropertyValue("CharFontName", "Verdana")          'Carattere tipo (TAHOMA oppure ARIAL )
         m_OggCursoreTesto.SetPropertyValue("CharHeight", 12)                  'DIMENSIONI                        
         m_OggCursoreTesto.SetPropertyValue("CharShadowed", False)             'Ombreggiatura 
@@ -646,7 +653,8 @@ Public Class clsOO_Testo
     Public Sub InserisciLinea()
         ' Takes the text from the cursor, so this also works when the cursor is inside a cell.
         m_OggTesto = m_OggCursoreTesto.getText()
-        m_OggTesto.insertControlCharacter(m_OggCursoreTesto, "com.sun.star.text.ControlCharacter.LINE_BREAK", False)
+        ' 1 is com.sun.star.text.ControlCharacter.LINE_BREAK.
+        m_OggTesto.insertControlCharacter(m_OggCursoreTesto, 1, False)
     End Sub
     Public Sub Rimpiazza(ByVal StringaDaRicercare As String, ByVal StringaDaSostituire As String)
         Try
@@ -689,7 +697,7 @@ Public Class clsOO_Testo
         m_OggCursoreVisibile.gotoEnd(False)
         If (SecondaParola.Length > 0) Then
             m_OggCursoreVisibile.goLeft(SecondaParola.Length, True)
-            m_OggCursoreVisibile.CharColor = &HFF                    'Colore rosso
+            m_OggCursoreVisibile.CharColor = &HFF0000                'Colore rosso
         End If
         ' Selects the whole cell so alignment and font apply to every character without changing
         ' the colours set above.

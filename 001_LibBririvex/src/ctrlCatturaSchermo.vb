@@ -112,6 +112,12 @@ Public Class ctrlCatturaSchermo
         ImmagineSchermataRidottaEVera = New Bitmap(ImmagineSchermataRidotta, New Size(LarghezzaProporzionale, AltezzaApprossimata))
 
         ImmagineSchermataRidottaEVera.Save(NomeFileInUscita, System.Drawing.Imaging.ImageFormat.Png)
+        ' Released once saved, so repeated captures do not pile up handles and memory.
+        Renderer.Dispose()
+        AreaDisponibile.Dispose()
+        ImmagineSchermata.Dispose()
+        ImmagineSchermataRidotta.Dispose()
+        ImmagineSchermataRidottaEVera.Dispose()
 
         If ApriImmagine Then
             ' Opens the PNG with the program associated with the extension.

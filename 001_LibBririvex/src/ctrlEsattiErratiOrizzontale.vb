@@ -86,7 +86,10 @@ Public Class ctrlEsattiErratiOrizzontale
                 Try
                     Dim BitmapSi As System.Drawing.Bitmap
                     BitmapSi = New System.Drawing.Bitmap(NomeFileImmagineSi)
+                    Dim Precedente As System.Drawing.Image = ImgSi.Image
                     ImgSi.Image = BitmapSi
+                    ' The picture it replaces is released, with its lock on its file.
+                    If Precedente IsNot Nothing Then Precedente.Dispose()
                 Catch ex As Exception
 
                 End Try
@@ -96,7 +99,9 @@ Public Class ctrlEsattiErratiOrizzontale
                 Try
                     Dim BitmapNo As System.Drawing.Bitmap
                     BitmapNo = New System.Drawing.Bitmap(NomeFileImmagineNo)
+                    Dim Precedente As System.Drawing.Image = ImgNo.Image
                     ImgNo.Image = BitmapNo
+                    If Precedente IsNot Nothing Then Precedente.Dispose()
                 Catch ex As Exception
 
                 End Try

@@ -95,14 +95,19 @@ Public Class ctrlEsattiErratiVerticale
             If NomeFileImmagineSi <> "" Then
                 Try
                     Dim b As New System.Drawing.Bitmap(NomeFileImmagineSi)
+                    Dim Precedente As System.Drawing.Image = ImgSi.Image
                     ImgSi.Image = b
+                    ' The picture it replaces is released, with its lock on its file.
+                    If Precedente IsNot Nothing Then Precedente.Dispose()
                 Catch ex As Exception
                 End Try
             End If
             If NomeFileImmagineNo <> "" Then
                 Try
                     Dim b As New System.Drawing.Bitmap(NomeFileImmagineNo)
+                    Dim Precedente As System.Drawing.Image = ImgNo.Image
                     ImgNo.Image = b
+                    If Precedente IsNot Nothing Then Precedente.Dispose()
                 Catch ex As Exception
                 End Try
             End If

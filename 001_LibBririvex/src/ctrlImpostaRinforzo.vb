@@ -33,7 +33,10 @@ Public Class ctrlImpostaRinforzo
             m_NomeImmagineSi = value
             ' On a bad path the field is cleared, but the box keeps its previous image.
             Try
+                Dim Precedente As Image = Me.PictureBoxSi.Image
                 Me.PictureBoxSi.Image = Image.FromFile(m_NomeImmagineSi)
+                ' The picture it replaces is released, with its lock on its file.
+                If Precedente IsNot Nothing Then Precedente.Dispose()
             Catch ex As Exception
                 m_NomeImmagineSi = ""
             End Try
@@ -47,7 +50,9 @@ Public Class ctrlImpostaRinforzo
         Set(ByVal value As String)
             m_NomeImmagineNo = value
             Try
+                Dim Precedente As Image = Me.PictureBoxNo.Image
                 Me.PictureBoxNo.Image = Image.FromFile(m_NomeImmagineNo)
+                If Precedente IsNot Nothing Then Precedente.Dispose()
             Catch ex As Exception
                 m_NomeImmagineNo = ""
             End Try
@@ -107,7 +112,9 @@ Public Class ctrlImpostaRinforzo
             ' The name is stored only after the image loads; a rejected file clears the name and
             ' leaves the old image shown.
             Try
+                Dim Precedente As Image = Me.PictureBoxSi.Image
                 Me.PictureBoxSi.Image = Image.FromFile(d.FileName)
+                If Precedente IsNot Nothing Then Precedente.Dispose()
                 m_NomeImmagineSi = d.FileName
             Catch ex As Exception
                 m_NomeImmagineSi = ""
@@ -122,7 +129,9 @@ Public Class ctrlImpostaRinforzo
         If d.ShowDialog = DialogResult.OK Then
 
             Try
+                Dim Precedente As Image = Me.PictureBoxNo.Image
                 Me.PictureBoxNo.Image = Image.FromFile(d.FileName)
+                If Precedente IsNot Nothing Then Precedente.Dispose()
                 m_NomeImmagineNo = d.FileName
             Catch ex As Exception
                 m_NomeImmagineNo = ""

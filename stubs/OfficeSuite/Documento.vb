@@ -51,9 +51,12 @@ Namespace com.sun.star
             Inserisci(Cursore, New Elemento With {.Oggetto = Contenuto})
         End Sub
 
-        Public Sub insertControlCharacter(ByVal Cursore As CursoreTesto, ByVal Carattere As Object, ByVal Assorbi As Boolean)
-            Dim Interruzione As Boolean = Convert.ToString(Carattere).EndsWith("PARAGRAPH_BREAK") OrElse Convert.ToString(Carattere) = "0"
-            insertString(Cursore, If(Interruzione, vbLf, "↵"), Assorbi)
+        ''' <summary>
+        ''' Carattere is a com.sun.star.text.ControlCharacter number: 0 PARAGRAPH_BREAK, 1 LINE_BREAK.
+        ''' </summary>
+        Public Sub insertControlCharacter(ByVal Cursore As CursoreTesto, ByVal Carattere As Short, ByVal Assorbi As Boolean)
+            If Carattere > 1 Then Throw New NotSupportedException("Carattere di controllo " & Carattere)
+            insertString(Cursore, If(Carattere = 0, vbLf, "↵"), Assorbi)
         End Sub
 
         Private Sub Inserisci(ByVal Cursore As CursoreTesto, ByVal Nuovo As Elemento)
@@ -183,6 +186,8 @@ Namespace com.sun.star
 
         Public Overrides Sub setPropertyValue(ByVal Nome As String, ByVal Valore As Object)
             MyBase.setPropertyValue(Nome, Valore)
+            ' In an empty text they go to its paragraph, and so to the text that it is given next.
+            If Testo.Elementi.Count = 0 Then Testo.setPropertyValue(Nome, Valore)
             For i As Integer = Math.Min(Posizione, Ancora) To Math.Min(Math.Max(Posizione, Ancora), Testo.Elementi.Count) - 1
                 If Testo.Elementi(i).Oggetto Is Nothing Then
                     Testo.Elementi(i).Proprieta = New Dictionary(Of String, Object)(Testo.Elementi(i).Proprieta, StringComparer.OrdinalIgnoreCase)
@@ -244,7 +249,7 @@ Namespace com.sun.star
             End Get
             Set(ByVal value As String)
                 Elementi.Clear()
-                Elementi.AddRange(value.Select(Function(c) New Elemento With {.Carattere = c, .Proprieta = New Dictionary(Of String, Object)}))
+                Elementi.AddRange(value.Select(Function(c) New Elemento With {.Carattere = c, .Proprieta = New Dictionary(Of String, Object)(Proprieta, StringComparer.OrdinalIgnoreCase)}))
             End Set
         End Property
 

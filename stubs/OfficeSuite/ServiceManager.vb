@@ -93,10 +93,20 @@ Namespace com.sun.star
             Return Url.Substring(8).Replace("|", ":").Replace("%20", " ")
         End Function
 
+        ''' <summary>
+        ''' The suite takes each argument as a PropertyValue: an empty slot makes the call fail.
+        ''' </summary>
+        Public Sub ControllaArgomenti(ByVal Argomenti As Object)
+            For Each a As Object In Argomenti
+                If Not TypeOf a Is ValoreProprieta Then Throw New ArgumentException("Argomento non convertibile in PropertyValue")
+            Next
+        End Sub
+
         Public Function Argomento(ByVal Argomenti As Object, ByVal Nome As String) As Object
             If Argomenti Is Nothing Then Return Nothing
+            ControllaArgomenti(Argomenti)
             For Each a As Object In Argomenti
-                If TypeOf a Is ValoreProprieta AndAlso DirectCast(a, ValoreProprieta).Name = Nome Then Return DirectCast(a, ValoreProprieta).Value
+                If DirectCast(a, ValoreProprieta).Name = Nome Then Return DirectCast(a, ValoreProprieta).Value
             Next
             Return Nothing
         End Function
@@ -111,6 +121,7 @@ Namespace com.sun.star
         Private Corrente As Object
 
         Public Function loadComponentFromURL(ByVal Url As String, ByVal Cornice As String, ByVal Opzioni As Integer, ByVal Argomenti As Object) As Object
+            ControllaArgomenti(Argomenti)
             Select Case Url
                 Case "private:factory/swriter"
                     Corrente = New DocumentoTesto()
