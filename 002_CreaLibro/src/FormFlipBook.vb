@@ -11,7 +11,8 @@ Public Class FormFlipBook
     Dim SorgenteOk As Boolean = False
     Dim DestinazioneOk As Boolean = False
     ''' <summary>
-    ''' A double quote character, used to build the HTML attribute values in CreaIndice.
+    ''' A double quote character, used to build the HTML attribute values in CreaIndice and to
+    ''' quote the video's path for the player.
     ''' </summary>
     Dim Virgolette As String = Chr(34)
     Dim NomeFileMusica As String = ""
@@ -152,11 +153,11 @@ Public Class FormFlipBook
             ' overwritten. If libro1 and libro2 exist, the book goes into libro3. Because the
             ' folder is always new, the File.Copy calls below, which do not overwrite, cannot hit
             ' an existing file.
-            Dim NomeLibro As Integer = 1
-            NomeCartellaLibro = NomeCartellaDestinazione & "/libro" & NomeLibro.ToString.Trim & "/"
+            Dim NumeroLibro As Integer = 1
+            NomeCartellaLibro = NomeCartellaDestinazione & "/libro" & NumeroLibro.ToString.Trim & "/"
             While Directory.Exists(NomeCartellaLibro)
-                NomeLibro += 1
-                NomeCartellaLibro = NomeCartellaDestinazione & "/libro" & NomeLibro.ToString.Trim & "/"
+                NumeroLibro += 1
+                NomeCartellaLibro = NomeCartellaDestinazione & "/libro" & NumeroLibro.ToString.Trim & "/"
             End While
             System.IO.Directory.CreateDirectory(NomeCartellaLibro)
 
@@ -184,9 +185,8 @@ Public Class FormFlipBook
 
 
     Private Sub CreaPreview()
-        ' Chr(13) & Chr(10) is a line break for the multi-line progress label.
-        Dim TestoDaScrivere As String = "Sto realizzando l'anteprima dell'indice." & Chr(13) & Chr(10)
-        TestoDaScrivere &= "Potrei impiegare alcuni minuti" & Chr(13) & Chr(10)
+        Dim TestoDaScrivere As String = "Sto realizzando l'anteprima dell'indice." & vbCrLf
+        TestoDaScrivere &= "Potrei impiegare alcuni minuti" & vbCrLf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         Dim altezzaTotale As Integer
@@ -200,9 +200,9 @@ Public Class FormFlipBook
         ' side by side.
         altezzaTotale = 61 * NumeroImmaginiDaMettere
 
-        Dim larghezzaTOtale As Integer = 90
+        Dim larghezzaTotale As Integer = 90
 
-        Dim bitmap As New Bitmap(larghezzaTOtale, altezzaTotale)
+        Dim bitmap As New Bitmap(larghezzaTotale, altezzaTotale)
         Dim grafico As Graphics = Graphics.FromImage(bitmap)
         Dim mioImage As Image = Image.FromFile(NomeCartellaImmaginiSorgente & "/pag1.jpg")
         ' Each page and its thumbnail are released once drawn, and the preview once saved.
@@ -241,8 +241,8 @@ Public Class FormFlipBook
     Private Sub CreaCSS()
         Dim linee As String() = System.IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "/system/modificare/libro2.txt")
         For riga As Integer = 0 To linee.Count - 1
-            Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
-            TestoDaScrivere &= "Libro.css" & Chr(13) & Chr(10)
+            Dim TestoDaScrivere As String = "Sto realizzando il libro." & vbCrLf
+            TestoDaScrivere &= "Libro.css" & vbCrLf
 
             ' The match is exact after trimming, including the trailing "// modificare" text. If
             ' the template line changes at all, the colour is left as in the template.
@@ -259,8 +259,8 @@ Public Class FormFlipBook
     Private Sub CreaIndice()
         Dim linee As String() = System.IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "/system/modificare/libro1.txt")
         For riga As Integer = 0 To linee.Count - 1
-            Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
-            TestoDaScrivere &= "Libro.html" & Chr(13) & Chr(10)
+            Dim TestoDaScrivere As String = "Sto realizzando il libro." & vbCrLf
+            TestoDaScrivere &= "Libro.html" & vbCrLf
 
             ' Both template markers must match exactly after trimming. The pages line receives the
             ' page count. The music marker becomes an audio element, or an empty line when no
@@ -293,125 +293,125 @@ Public Class FormFlipBook
         Dim cartelladestinazioneJs As String = NomeCartellaLibro & "js/"
         System.IO.Directory.CreateDirectory(cartelladestinazioneJs)
         Dim nf As String = "compress.sh"
-        Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        Dim TestoDaScrivere As String = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "libro.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "hash.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "jgestures.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "jGestures-license.txt"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "jquery.min.1.7.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "jquery.mousewheel.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "jquery-ui-1.8.20.custom.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "modernizr.2.5.3.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "scissor.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "scissor.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "screenfull.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "turn.html4.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "turn.html4.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "turn.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "turn.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "zoom.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineJS & nf, cartelladestinazioneJs & nf)
 
         nf = "zoom.min.js"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
@@ -424,35 +424,35 @@ Public Class FormFlipBook
         Dim cartelladestinazioneImg As String = NomeCartellaLibro & "img/"
         System.IO.Directory.CreateDirectory(cartelladestinazioneImg)
         Dim nf As String = "favicon.png"
-        Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        Dim TestoDaScrivere As String = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineImg & nf, cartelladestinazioneImg & nf)
 
         nf = "frecce.png"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineImg & nf, cartelladestinazioneImg & nf)
 
         nf = "fs.png"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineImg & nf, cartelladestinazioneImg & nf)
 
         nf = "loader.gif"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineImg & nf, cartelladestinazioneImg & nf)
 
         nf = "zoom-icons.png"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
@@ -464,14 +464,14 @@ Public Class FormFlipBook
         Dim cartelladestinazioneCSS As String = NomeCartellaLibro & "css/"
         System.IO.Directory.CreateDirectory(cartelladestinazioneCSS)
         Dim nf As String = "jquery.ui.css"
-        Dim TestoDaScrivere As String = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        Dim TestoDaScrivere As String = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
         System.IO.File.Copy(cartellaorigineCSS & nf, cartelladestinazioneCSS & nf)
 
         nf = "jquery.ui.html4.css"
-        TestoDaScrivere = "Sto realizzando il libro." & Chr(13) & Chr(10)
+        TestoDaScrivere = "Sto realizzando il libro." & vbCrLf
         TestoDaScrivere &= nf
         LabelStoRealizzando.Text = TestoDaScrivere
         My.Application.DoEvents()
@@ -485,21 +485,21 @@ Public Class FormFlipBook
     ''' </summary>
     Private Sub CreaPagine()
         Dim mioImage As Image
-        Dim mia As Image
-        Dim mib As Image
+        Dim Pagina As Image
+        Dim PaginaGrande As Image
         For x As Integer = 1 To QuanteImmagini
             LabelStoRealizzando.Text = "Sto realizzando la pagina" & x.ToString
             My.Application.DoEvents()
             mioImage = System.Drawing.Image.FromFile(NomeCartellaImmaginiSorgente & "/pag" & x.ToString.Trim & ".jpg")
-            mia = RidimensionaImmagine(mioImage, 650, 460)
-            mia.Save(NomeCartellaImmaginiDestinazione & x.ToString.Trim & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            Pagina = RidimensionaImmagine(mioImage, 650, 460)
+            Pagina.Save(NomeCartellaImmaginiDestinazione & x.ToString.Trim & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
 
-            mib = RidimensionaImmagine(mioImage, 1450, 1025)
-            mib.Save(NomeCartellaImmaginiDestinazione & x.ToString.Trim & "-large.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            PaginaGrande = RidimensionaImmagine(mioImage, 1450, 1025)
+            PaginaGrande.Save(NomeCartellaImmaginiDestinazione & x.ToString.Trim & "-large.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
             ' Released at once, so memory does not pile up over many pages and pagN.jpg is unlocked.
             mioImage.Dispose()
-            mia.Dispose()
-            mib.Dispose()
+            Pagina.Dispose()
+            PaginaGrande.Dispose()
 
         Next
     End Sub
@@ -585,7 +585,7 @@ Public Class FormFlipBook
 
     Private Sub RealizzareIlFlipbookToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareIlFlipbookToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/01.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/01.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/01.mp4")
         End Try
@@ -593,7 +593,7 @@ Public Class FormFlipBook
 
     Private Sub CaratteristicheDelPDFToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CaratteristicheDelPDFToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/02.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/02.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/02.mp4")
         End Try
@@ -601,7 +601,7 @@ Public Class FormFlipBook
 
     Private Sub RealizzareLoSchemaUtilizzandoGoogleDriveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareLoSchemaUtilizzandoGoogleDriveToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/03.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/03.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/03.mp4")
         End Try
@@ -609,7 +609,7 @@ Public Class FormFlipBook
 
     Private Sub CondividereLoSchemaUtilizzandoGoogleDriveConAccountPerGliStudentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CondividereLoSchemaUtilizzandoGoogleDriveConAccountPerGliStudentiToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/04.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/04.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/04.mp4")
         End Try
@@ -617,7 +617,7 @@ Public Class FormFlipBook
 
     Private Sub CondividereLoSchemaUtilizzandoGoogleDriveSenzaAccountPerGliStudentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CondividereLoSchemaUtilizzandoGoogleDriveSenzaAccountPerGliStudentiToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/05.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/05.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/05.mp4")
         End Try
@@ -625,7 +625,7 @@ Public Class FormFlipBook
 
     Private Sub RealizzareIlGiornalinoOfflineUtilizzandoUnElaboratoreDiTestiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareIlGiornalinoOfflineUtilizzandoUnElaboratoreDiTestiToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/06.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/06.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/06.mp4")
         End Try
@@ -633,7 +633,7 @@ Public Class FormFlipBook
 
     Private Sub RealizzareIlGiornalinoOfflineUtilizzandoUnoStrumentoDiPresentazioneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealizzareIlGiornalinoOfflineUtilizzandoUnoStrumentoDiPresentazioneToolStripMenuItem.Click
         Try
-            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Chr(34) & My.Application.Info.DirectoryPath & "/indicazioni/07.mp4" & Chr(34))
+            CaricaFileConParametriERimaniInAttesa(My.Application.Info.DirectoryPath & "/indicazioni/", "MP4Player.exe", Virgolette & My.Application.Info.DirectoryPath & "/indicazioni/07.mp4" & Virgolette)
         Catch ex As Exception
             Process.Start(My.Application.Info.DirectoryPath & "/indicazioni/07.mp4")
         End Try
