@@ -106,11 +106,7 @@ Public Class ClsOO_Calcolo
     ''' Needs m_OggServiceManager to be set already. Each call creates a new instance.
     ''' </summary>
     Public Shared Function CreateUnoService(ByVal serviceName As String) As Object
-        Dim oServiceManager As Object
-        Dim oService As Object
-        oServiceManager = m_OggServiceManager.createInstance(serviceName)
-        oService = oServiceManager
-        CreateUnoService = oService
+        CreateUnoService = m_OggServiceManager.createInstance(serviceName)
     End Function
     Public Shared Function ConvertToUrl(ByVal strFile As String) As String
 
@@ -197,10 +193,10 @@ Public Class ClsOO_Calcolo
     'PROCEDURA CHE STAMPA UNA GRIGLIA CARICATA CON I DATI DI UN RECORDSET'
     Public Shared Sub StampaGriglia(ByRef DataGridViewDaStampare As System.Windows.Forms.DataGridView, ByVal Titolo As String)
 
-        Dim TotaleLarghezza, NumColonneVisibili As Integer
+        Dim TotaleLarghezza, NumeroColonne As Integer
         Dim LarghezzaColonne(), LarghezzaOttimizzataColonne() As Integer
         Dim IndiceRiga, ColInizio As Integer
-        Dim ColonnaSelezionata As System.Windows.Forms.DataGridViewCell
+        Dim CellaSelezionata As System.Windows.Forms.DataGridViewCell
         Dim IndiceColonna As Integer
         Dim RigaCorrente As Integer
         Dim oProprietaDocumento As Object
@@ -257,18 +253,18 @@ Public Class ClsOO_Calcolo
         ReDim LarghezzaColonne(DataGridViewDaStampare.ColumnCount - 1)
         ReDim LarghezzaOttimizzataColonne(DataGridViewDaStampare.ColumnCount - 1)
         TotaleLarghezza = 0
-        NumColonneVisibili = 0
+        NumeroColonne = 0
 
-        ' Every column is counted, hidden or not, so NumColonneVisibili always equals ColumnCount.
-        ' Only visible widths go into TotaleLarghezza, the width that the page shares out.
+        ' Every column is counted, hidden or not. Only visible widths go into TotaleLarghezza, the
+        ' width that the page shares out.
         For iCol = 0 To DataGridViewDaStampare.ColumnCount - 1
-            NumColonneVisibili = NumColonneVisibili + 1
+            NumeroColonne = NumeroColonne + 1
             LarghezzaColonne(iCol) = DataGridViewDaStampare.Columns(iCol).Width
             If DataGridViewDaStampare.Columns(iCol).Visible Then TotaleLarghezza = TotaleLarghezza + LarghezzaColonne(iCol)
         Next
 
         'TOTAL MISURA IN PIXEL
-        For iCol = 0 To NumColonneVisibili - 1
+        For iCol = 0 To NumeroColonne - 1
             If DataGridViewDaStampare.Columns(iCol).Visible = True Then
                 ' Each width becomes its share of 20000 (1/100 mm). For example, with a total of 600
                 ' px, a 200 px column gets Int(20000 * 200 / 600) = 6666, so the printed widths add
@@ -287,7 +283,7 @@ Public Class ClsOO_Calcolo
         ' IMPORTANTE PER RIGHE NUOVE PER ESPANDERSI VERTICALMENTE
         m_RigaFoglioCalcolo.optimalHeight = True
 
-        For iCol = 0 To NumColonneVisibili - 1
+        For iCol = 0 To NumeroColonne - 1
             If DataGridViewDaStampare.Columns(iCol).Visible = True Then
                 Call ImpostaLarghezzaColonna(iCol, LarghezzaOttimizzataColonne(iCol))
             Else
@@ -301,7 +297,7 @@ Public Class ClsOO_Calcolo
         StringaCella = ""
         'prima stampa una riga per il titolo
         'impostare titolo come colonna unica - righe da allargare
-        m_IntervalloDiCelleFoglioCalcolo = m_OggFoglio.getCellRangeByPosition(0, 0, NumColonneVisibili - 1, 0)
+        m_IntervalloDiCelleFoglioCalcolo = m_OggFoglio.getCellRangeByPosition(0, 0, NumeroColonne - 1, 0)
         m_IntervalloDiCelleFoglioCalcolo.merge(True)
         ' 2 is CENTER in CellVertJustify.
         m_IntervalloDiCelleFoglioCalcolo.VertJustify = 2
@@ -326,7 +322,7 @@ Public Class ClsOO_Calcolo
         RigaCorrente = 2
 
         'questa presenta la prima riga di titoli delle colonne stampabili
-        For IndiceColonna = 0 To NumColonneVisibili - 1
+        For IndiceColonna = 0 To NumeroColonne - 1
             If DataGridViewDaStampare.Columns(IndiceColonna).Visible = True Then
                 ColInizio = IndiceColonna
                 StringaCella = DataGridViewDaStampare.Columns(IndiceColonna).HeaderText
@@ -340,15 +336,15 @@ Public Class ClsOO_Calcolo
         Next
 
         ' Cell (0, 0) exists only in a grid with rows; a grid with none prints its headers alone.
-        If DataGridViewDaStampare.RowCount > 0 Then ColonnaSelezionata = DataGridViewDaStampare(0, 0)
+        If DataGridViewDaStampare.RowCount > 0 Then CellaSelezionata = DataGridViewDaStampare(0, 0)
 
         For IndiceRiga = 0 To DataGridViewDaStampare.RowCount - 1
             For IndiceColonna = 0 To DataGridViewDaStampare.ColumnCount - 1
                 If DataGridViewDaStampare.Columns(IndiceColonna).Visible = True Then
-                    ColonnaSelezionata = DataGridViewDaStampare(IndiceColonna, IndiceRiga)
+                    CellaSelezionata = DataGridViewDaStampare(IndiceColonna, IndiceRiga)
                     ' Moving CurrentCell changes the grid's selection and may scroll it. After the
                     ' loop the last visible cell stays selected.
-                    DataGridViewDaStampare.CurrentCell = ColonnaSelezionata
+                    DataGridViewDaStampare.CurrentCell = CellaSelezionata
                     ColInizio = IndiceColonna
                     ' Data starts at sheet row 3: row 0 holds the title, row 1 stays blank and row
                     ' 2 holds the headers.
@@ -375,49 +371,49 @@ Public Class ClsOO_Calcolo
 
     End Sub
 
-    Public Shared Sub InserisciBordoSinistra(ByVal NumeroRighe As Integer, ByVal QualeColore As Long)
+    Public Shared Sub InserisciBordoSinistra(ByVal SpessoreLinea As Integer, ByVal QualeColore As Long)
         ' Bordo sinistro della cella.
         Dim oCellBorder As Object
         ' The sheet's current LeftBorder serves as the template for all four sides. The caller
         ' must have set m_IntervalloDiCelleFoglioCalcolo first.
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.OuterLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = SpessoreLinea
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("LeftBorder", oCellBorder)
     End Sub
 
-    Public Shared Sub InserisciBordoDestra(ByVal NumeroRighe As Integer, ByVal QualeColore As Long)
+    Public Shared Sub InserisciBordoDestra(ByVal SpessoreLinea As Integer, ByVal QualeColore As Long)
         ' Bordo destro della cella.
         Dim oCellBorder As Object
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.OuterLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = SpessoreLinea
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("RightBorder", oCellBorder)
     End Sub
 
 
-    Public Shared Sub InserisciBordoSopra(ByVal NumeroRighe As Integer, ByVal QualeColore As Long)
+    Public Shared Sub InserisciBordoSopra(ByVal SpessoreLinea As Integer, ByVal QualeColore As Long)
         ' Bordo superiore della cella.
         Dim oCellBorder As Object
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.OuterLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = SpessoreLinea
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("TopBorder", oCellBorder)
     End Sub
 
 
-    Public Shared Sub InserisciBordoSotto(ByVal NumeroRighe As Integer, ByVal QualeColore As Long)
+    Public Shared Sub InserisciBordoSotto(ByVal SpessoreLinea As Integer, ByVal QualeColore As Long)
         ' Bordo inferiore della cella.
         Dim oCellBorder As Object
         oCellBorder = m_OggFoglio.LeftBorder
         ' Parametri di spessore e colore.
-        oCellBorder.OuterLineWidth = NumeroRighe
+        oCellBorder.OuterLineWidth = SpessoreLinea
         oCellBorder.Color = QualeColore
         ' Applicazione dei parametri all'intervallo di celle.
         m_IntervalloDiCelleFoglioCalcolo.SetPropertyValue("BottomBorder", oCellBorder)
