@@ -55,18 +55,18 @@ Public Class clsOO_Testo
     End Sub
     Public Shared Sub DocumentoOrizzontale()
         Try
-            Dim m_OggStile As Object
-            Dim m_OggPageStyles As Object
-            Dim m_OggStileDiPagina As Object
-            m_OggStile = m_OggDocumento.StyleFamilies
-            m_OggPageStyles = m_OggStile.getByName("PageStyles")
-            m_OggStileDiPagina = m_OggPageStyles.getByName("Standard")
+            Dim OggFamiglieStili As Object
+            Dim OggStiliDiPagina As Object
+            Dim OggStileDiPagina As Object
+            OggFamiglieStili = m_OggDocumento.StyleFamilies
+            OggStiliDiPagina = OggFamiglieStili.getByName("PageStyles")
+            OggStileDiPagina = OggStiliDiPagina.getByName("Standard")
             ' IsLandscape alone does not swap the page size, so width and height are set too. The
             ' units are 1/100 mm, so 29700 x 21000 is 297 x 210 mm. Only the "Standard" page style
             ' changes.
-            m_OggStileDiPagina.IsLandscape = True
-            m_OggStileDiPagina.Width = 29700         'A4
-            m_OggStileDiPagina.Height = 21000        'A4
+            OggStileDiPagina.IsLandscape = True
+            OggStileDiPagina.Width = 29700         'A4
+            OggStileDiPagina.Height = 21000        'A4
         Catch ex As Exception
         End Try
     End Sub
@@ -102,7 +102,6 @@ Public Class clsOO_Testo
             m_OggTesto = Nothing
             m_OggDocumento = Nothing
             m_OggServiceManager = Nothing
-            m_OggServiceManager = Nothing
             DocumentoDaChiudere.close(True)
         Catch ex As Exception
         End Try
@@ -111,7 +110,7 @@ Public Class clsOO_Testo
         Dim IndiceSerie, TestoDataFile As String
         Dim NumeroFile As Integer
         ' Day and month are not zero-padded, giving names like d_m_yyyy-1.odt.
-        TestoDataFile = (Today.Day & "_" & Today.Month & "_" & Today.Year).ToString
+        TestoDataFile = Today.Day & "_" & Today.Month & "_" & Today.Year
         NumeroFile = 1
         IndiceSerie = clsGestioneCartelle.NomeCartellaProgramma & TestoDataFile & "-" & NumeroFile.ToString.Trim & ".odt"
         ' Takes the first free suffix, -1, -2 and so on, so an existing report is never
@@ -146,7 +145,7 @@ Public Class clsOO_Testo
             m_OggCursoreTesto.paraAdjust = 2
             m_OggTesto.insertString(m_OggCursoreTesto, NomeReport & vbCrLf, False)
         End If
-        TestoDataFile = (Today.Day & "_" & Today.Month & "_" & Today.Year).ToString
+        TestoDataFile = Today.Day & "_" & Today.Month & "_" & Today.Year
         NumeroFile = 1
         ' The typed name goes into the file path as entered.
         Dim IndiceSerie As String = clsGestioneCartelle.NomeCartellaProgramma & NomeReport & "-" & TestoDataFile & "-" & NumeroFile.ToString.Trim & ".pdf"
@@ -168,11 +167,7 @@ Public Class clsOO_Testo
         Return args
     End Function
     Public Shared Function CreateUnoService(ByVal serviceName As String) As Object
-        Dim oService As Object
-        Dim oDataOutput As Object
-        oService = m_OggServiceManager.createInstance(serviceName)
-        oDataOutput = oService
-        CreateUnoService = oDataOutput
+        CreateUnoService = m_OggServiceManager.createInstance(serviceName)
     End Function
     Public Shared Function ConvertToUrl(ByVal strFile As String) As String
         strFile = Replace(strFile, "\", "/")
@@ -249,7 +244,7 @@ Public Class clsOO_Testo
         Crea_OggCursoreTesto()
 
         Dim stringadata As String
-        stringadata = (Today.Day & "/" & Today.Month & "/" & Today.Year).ToString & vbCrLf
+        stringadata = Today.Day & "/" & Today.Month & "/" & Today.Year & vbCrLf
         m_OggTesto.insertString(m_OggCursoreTesto, stringadata, False)
     End Sub
     Public Shared Sub InserisciTitolo(ByVal StringaTesto As String)
@@ -265,12 +260,10 @@ Public Class clsOO_Testo
         m_OggTesto.insertString(m_OggCursoreTesto, StringaTesto, False)
     End Sub
     Public Shared Sub CreaReportImmaginiTabellaUnaColonna()
-        Dim NomeCartellaImmagini As String
         Dim NomeFileImmagine As String
         Dim MatriceImmagini() As String
         Dim Indice As Integer
         Dim NumeroImmagini As Integer
-        NomeCartellaImmagini = clsGestioneCartelle.NomeCartellaFileTemporanei
         NumeroImmagini = 0
         Dim NomeRadice As String
         NomeRadice = clsGestioneCartelle.RadicePerReport
@@ -296,12 +289,10 @@ Public Class clsOO_Testo
         Next
     End Sub
     Public Shared Sub CreaReportImmaginiTabellaDueColonne()
-        Dim NomeCartellaImmagini As String
         Dim NomeFileImmagine As String
         Dim MatriceImmagini() As String
         Dim Indice, IndiceImage As Integer
         Dim NumeroImmagini As Integer
-        NomeCartellaImmagini = clsGestioneCartelle.NomeCartellaFileTemporanei
         NumeroImmagini = 0
         Dim NomeRadice As String
         NomeRadice = clsGestioneCartelle.RadicePerReport
@@ -337,12 +328,10 @@ Public Class clsOO_Testo
         Next
     End Sub
     Public Shared Sub CreaReportImmaginiTabellaTreColonne()
-        Dim NomeCartellaImmagini As String
         Dim NomeFileImmagine As String
         Dim MatriceImmagini() As String
         Dim Indice, IndiceImage As Integer
         Dim NumeroImmagini As Integer
-        NomeCartellaImmagini = clsGestioneCartelle.NomeCartellaFileTemporanei
         NumeroImmagini = 0
         Dim NomeRadice As String
         NomeRadice = clsGestioneCartelle.RadicePerReport
@@ -380,12 +369,10 @@ Public Class clsOO_Testo
         Next
     End Sub
     Public Shared Sub CreaReportImmaginiTabellaTreColonneSpazioScrittura()
-        Dim NomeCartellaImmagini As String
         Dim NomeFileImmagine As String
         Dim MatriceImmagini() As String
         Dim Indice, IndiceImage As Integer
         Dim NumeroImmagini As Integer
-        NomeCartellaImmagini = clsGestioneCartelle.NomeCartellaFileTemporanei
         NumeroImmagini = 0
         Dim NomeRadice As String
         NomeRadice = clsGestioneCartelle.RadicePerReport
@@ -427,7 +414,7 @@ Public Class clsOO_Testo
     Public Shared Sub InserisciImmagineTabella(ByVal QualeColonna As Integer, ByVal QualeRiga As Integer, ByVal NomeImmagine As String, ByVal LarghezzaImmagine As Integer)
         If (System.IO.File.Exists(NomeImmagine) = False) Then Exit Sub
         Dim BitmapImmagine As Bitmap
-        Dim ALtezzaImmagine As Integer
+        Dim AltezzaImmagine As Integer
         Dim NomeCella As String
         ' Cell names are spreadsheet style, a letter plus a 1-based row: column 1 row 3 gives
         ' "A3". Chr(64 + n) yields one letter only for columns 1 to 26.
@@ -435,29 +422,27 @@ Public Class clsOO_Testo
         m_OggCella = m_OggTabella.getCellByName(NomeCella)
         ' Replaces any previous cell content before the image is added.
         m_OggCella.String = " "
-        Dim m_OggTestoCella1 As Object
-        m_OggTestoCella1 = m_OggCella.getText()
-        Dim m_OggCursoreCella1 As Object
-        m_OggCursoreCella1 = m_OggTestoCella1.createTextCursor()
-        Dim m_OggGrafico As Object
-        m_OggGrafico = OggettoGraficoIncluso(NomeImmagine)
-        m_OggGrafico.Width = LarghezzaImmagine
-        ' The Bitmap is used only to read the pixel width and height; both images are released
-        ' after, so the file is not left locked.
-        Dim ImmagineLetta As Image = System.Drawing.Image.FromFile(NomeImmagine)
-        BitmapImmagine = New Bitmap(ImmagineLetta)
-        ImmagineLetta.Dispose()
+        Dim OggTestoCella As Object
+        OggTestoCella = m_OggCella.getText()
+        Dim OggCursoreCella As Object
+        OggCursoreCella = OggTestoCella.createTextCursor()
+        Dim OggGrafico As Object
+        OggGrafico = OggettoGraficoIncluso(NomeImmagine)
+        OggGrafico.Width = LarghezzaImmagine
+        ' The Bitmap is used only to read the pixel width and height; it is released after, so the
+        ' file is not left locked.
+        BitmapImmagine = New Bitmap(NomeImmagine)
         ' Height keeps the image's aspect ratio from its pixel size, e.g. width 5000 with an
         ' 800x600 image gives 5000*600/800 = 3750. The division is floating point and is rounded
         ' when stored in the Integer.
-        ALtezzaImmagine = LarghezzaImmagine * BitmapImmagine.Height / BitmapImmagine.Width
+        AltezzaImmagine = LarghezzaImmagine * BitmapImmagine.Height / BitmapImmagine.Width
         BitmapImmagine.Dispose()
-        m_OggGrafico.Height = ALtezzaImmagine
+        OggGrafico.Height = AltezzaImmagine
         ' 1 is TextContentAnchorType.AS_CHARACTER, so the image flows like a character in the
         ' cell's paragraph and follows its centring.
-        m_OggGrafico.AnchorType = 1
-        m_OggCursoreCella1.paraAdjust = 3
-        m_OggTestoCella1.insertTextContent(m_OggCursoreCella1, m_OggGrafico, False)
+        OggGrafico.AnchorType = 1
+        OggCursoreCella.paraAdjust = 3
+        OggTestoCella.insertTextContent(OggCursoreCella, OggGrafico, False)
     End Sub
     Public Shared Sub InserisciTabella(ByVal NumeroColonne As Integer, ByVal NumeroRighe As Integer)
         Try
@@ -470,12 +455,10 @@ Public Class clsOO_Testo
         End Try
     End Sub
     Public Shared Sub CreaReportCompletoImmaginTestoTreColonne(ByVal Matrice() As String, Optional ByVal DimensioneFont As Integer = 12)
-        Dim NomeCartellaImmagini As String
         Dim NomeFileImmagine As String
         Dim MatriceImmagini() As String
         Dim Indice, IndiceImage As Integer
         Dim NumeroImmagini As Integer
-        NomeCartellaImmagini = clsGestioneCartelle.NomeCartellaFileTemporanei
         NumeroImmagini = 0
         Dim NomeRadice As String
         NomeRadice = clsGestioneCartelle.RadicePerReport
@@ -672,12 +655,12 @@ Public Class clsOO_Testo
     ''' </summary>
     Public Sub InserisciImmagine(ByVal NomeImmagine As String, ByVal LarghezzaImmagine As Integer, ByVal AltezzaImmagine As Integer)
         If (System.IO.File.Exists(NomeImmagine) = False) Then Exit Sub
-        Dim m_OggGrafico As Object
-        m_OggGrafico = OggettoGraficoIncluso(NomeImmagine)
-        m_OggGrafico.Width = LarghezzaImmagine
-        m_OggGrafico.Height = AltezzaImmagine
-        m_OggGrafico.AnchorType = 1
-        m_OggTesto.insertTextContent(m_OggCursoreTesto, m_OggGrafico, False)
+        Dim OggGrafico As Object
+        OggGrafico = OggettoGraficoIncluso(NomeImmagine)
+        OggGrafico.Width = LarghezzaImmagine
+        OggGrafico.Height = AltezzaImmagine
+        OggGrafico.AnchorType = 1
+        m_OggTesto.insertTextContent(m_OggCursoreTesto, OggGrafico, False)
     End Sub
     Public Sub ScriviNumeroDuePeriodiInTabella(ByVal QualeColonna As Integer, ByVal QualeRiga As Integer, ByVal ContenutoCella As String,
                                                ByVal PrimaParola As String, ByVal SecondaParola As String)
