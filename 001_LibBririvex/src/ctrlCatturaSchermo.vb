@@ -60,12 +60,10 @@ Public Class ctrlCatturaSchermo
                                Optional ByVal QuantiColoriTrasparenti As Integer = 0, _
                                Optional ByVal ApriImmagine As Boolean = False)
 
-        Dim AltezzaApprossimata As Integer
         Dim LarghezzaProporzionale As Integer
         Dim Renderer As Graphics
         Dim ImmagineSchermata As Bitmap
         Dim ImmagineSchermataRidotta As Bitmap
-        Dim ImmagineSchermataRidottaEVera As Bitmap
         Dim NomeFileInUscita As String
         Dim Contatore As Integer
         Dim I As Integer
@@ -101,23 +99,19 @@ Public Class ctrlCatturaSchermo
             Next
         End If
 
-        ImmagineSchermataRidotta = New Bitmap(ImmagineSchermata)
-
-        AltezzaApprossimata = AltezzaDefinita
         ' Keeps the aspect ratio: a 483x410 control with AltezzaDefinita 205 gives 241.5, which
         ' CInt rounds to even, so 242. A zero control height makes CInt fail with an overflow.
         LarghezzaProporzionale = CInt((Me.Width * AltezzaDefinita) / Me.Height)
 
 
-        ImmagineSchermataRidottaEVera = New Bitmap(ImmagineSchermataRidotta, New Size(LarghezzaProporzionale, AltezzaApprossimata))
+        ImmagineSchermataRidotta = New Bitmap(ImmagineSchermata, New Size(LarghezzaProporzionale, AltezzaDefinita))
 
-        ImmagineSchermataRidottaEVera.Save(NomeFileInUscita, System.Drawing.Imaging.ImageFormat.Png)
+        ImmagineSchermataRidotta.Save(NomeFileInUscita, System.Drawing.Imaging.ImageFormat.Png)
         ' Released once saved, so repeated captures do not pile up handles and memory.
         Renderer.Dispose()
         AreaDisponibile.Dispose()
         ImmagineSchermata.Dispose()
         ImmagineSchermataRidotta.Dispose()
-        ImmagineSchermataRidottaEVera.Dispose()
 
         If ApriImmagine Then
             ' Opens the PNG with the program associated with the extension.

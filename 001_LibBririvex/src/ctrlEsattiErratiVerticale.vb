@@ -77,9 +77,9 @@ Public Class ctrlEsattiErratiVerticale
         End Get
         Set(ByVal value As Integer)
             m_DimensioneFont = value
-            Dim s As New Font(EtichettaEsatti.Font.Name, CType(DimensioneFont, Single), FontStyle.Regular)
-            EtichettaErrati.Font = s
-            EtichettaEsatti.Font = s
+            Dim NuovoFont As New Font(EtichettaEsatti.Font.Name, DimensioneFont, FontStyle.Regular)
+            EtichettaErrati.Font = NuovoFont
+            EtichettaEsatti.Font = NuovoFont
         End Set
     End Property
 #End Region
@@ -94,9 +94,9 @@ Public Class ctrlEsattiErratiVerticale
         Try
             If NomeFileImmagineSi <> "" Then
                 Try
-                    Dim b As New System.Drawing.Bitmap(NomeFileImmagineSi)
+                    Dim BitmapSi As New System.Drawing.Bitmap(NomeFileImmagineSi)
                     Dim Precedente As System.Drawing.Image = ImgSi.Image
-                    ImgSi.Image = b
+                    ImgSi.Image = BitmapSi
                     ' The picture it replaces is released, with its lock on its file.
                     If Precedente IsNot Nothing Then Precedente.Dispose()
                 Catch ex As Exception
@@ -104,9 +104,9 @@ Public Class ctrlEsattiErratiVerticale
             End If
             If NomeFileImmagineNo <> "" Then
                 Try
-                    Dim b As New System.Drawing.Bitmap(NomeFileImmagineNo)
+                    Dim BitmapNo As New System.Drawing.Bitmap(NomeFileImmagineNo)
                     Dim Precedente As System.Drawing.Image = ImgNo.Image
-                    ImgNo.Image = b
+                    ImgNo.Image = BitmapNo
                     If Precedente IsNot Nothing Then Precedente.Dispose()
                 Catch ex As Exception
                 End Try

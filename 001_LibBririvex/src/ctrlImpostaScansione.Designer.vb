@@ -23,7 +23,7 @@ Partial Class ctrlImpostaScansione
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.RadioButtonTastiera = New System.Windows.Forms.RadioButton
-        Me.CheckBoxUtilizzaMouse = New System.Windows.Forms.CheckBox
+        Me.CheckBoxUtilizzaCursorePersonalizzato = New System.Windows.Forms.CheckBox
         Me.RadioButtonScansioneAutomatica = New System.Windows.Forms.RadioButton
         Me.RadioButtonScansioneManuale = New System.Windows.Forms.RadioButton
         Me.RadioButtonMouse = New System.Windows.Forms.RadioButton
@@ -42,15 +42,15 @@ Partial Class ctrlImpostaScansione
         Me.RadioButtonTastiera.Text = "Tastiera (frecce cursore - invio)"
         Me.RadioButtonTastiera.UseVisualStyleBackColor = True
         '
-        'CheckBoxUtilizzaMouse
+        'CheckBoxUtilizzaCursorePersonalizzato
         '
-        Me.CheckBoxUtilizzaMouse.AutoSize = True
-        Me.CheckBoxUtilizzaMouse.Location = New System.Drawing.Point(30, 311)
-        Me.CheckBoxUtilizzaMouse.Name = "CheckBoxUtilizzaMouse"
-        Me.CheckBoxUtilizzaMouse.Size = New System.Drawing.Size(438, 21)
-        Me.CheckBoxUtilizzaMouse.TabIndex = 49
-        Me.CheckBoxUtilizzaMouse.Text = "Permetti al programma di modificare temporaneamente il cursore"
-        Me.CheckBoxUtilizzaMouse.UseVisualStyleBackColor = True
+        Me.CheckBoxUtilizzaCursorePersonalizzato.AutoSize = True
+        Me.CheckBoxUtilizzaCursorePersonalizzato.Location = New System.Drawing.Point(30, 311)
+        Me.CheckBoxUtilizzaCursorePersonalizzato.Name = "CheckBoxUtilizzaCursorePersonalizzato"
+        Me.CheckBoxUtilizzaCursorePersonalizzato.Size = New System.Drawing.Size(438, 21)
+        Me.CheckBoxUtilizzaCursorePersonalizzato.TabIndex = 49
+        Me.CheckBoxUtilizzaCursorePersonalizzato.Text = "Permetti al programma di modificare temporaneamente il cursore"
+        Me.CheckBoxUtilizzaCursorePersonalizzato.UseVisualStyleBackColor = True
         '
         'RadioButtonScansioneAutomatica
         '
@@ -121,7 +121,7 @@ Partial Class ctrlImpostaScansione
         Me.BackColor = System.Drawing.Color.Transparent
         Me.Controls.Add(Me.CheckBoxUtilizzaClic)
         Me.Controls.Add(Me.RadioButtonTastiera)
-        Me.Controls.Add(Me.CheckBoxUtilizzaMouse)
+        Me.Controls.Add(Me.CheckBoxUtilizzaCursorePersonalizzato)
         Me.Controls.Add(Me.RadioButtonScansioneAutomatica)
         Me.Controls.Add(Me.RadioButtonScansioneManuale)
         Me.Controls.Add(Me.RadioButtonMouse)
@@ -134,7 +134,7 @@ Partial Class ctrlImpostaScansione
 
     End Sub
     Friend WithEvents RadioButtonTastiera As System.Windows.Forms.RadioButton
-    Friend WithEvents CheckBoxUtilizzaMouse As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxUtilizzaCursorePersonalizzato As System.Windows.Forms.CheckBox
     Friend WithEvents RadioButtonScansioneAutomatica As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButtonScansioneManuale As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButtonMouse As System.Windows.Forms.RadioButton

@@ -83,7 +83,7 @@ Public Class ctrlImpostaScansione
         End Get
         Set(ByVal value As Boolean)
             m_UtilizzaCursorePersonalizzato = value
-            CheckBoxUtilizzaMouse.Checked = m_UtilizzaCursorePersonalizzato
+            CheckBoxUtilizzaCursorePersonalizzato.Checked = m_UtilizzaCursorePersonalizzato
         End Set
     End Property
 
@@ -129,10 +129,10 @@ Public Class ctrlImpostaScansione
         End If
     End Sub
 
-    Private Sub CheckBoxUtilizzaCursorePersonalizzato_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxUtilizzaMouse.CheckedChanged
+    Private Sub CheckBoxUtilizzaCursorePersonalizzato_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxUtilizzaCursorePersonalizzato.CheckedChanged
         ' CheckState converts to Boolean: Unchecked gives False, while Checked or Indeterminate
         ' gives True.
-        m_UtilizzaCursorePersonalizzato = CheckBoxUtilizzaMouse.CheckState
+        m_UtilizzaCursorePersonalizzato = CheckBoxUtilizzaCursorePersonalizzato.CheckState
     End Sub
 
     ''' <summary>
